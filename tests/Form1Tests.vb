@@ -17,14 +17,21 @@ Public Class Form1Tests
     End Using
   End Function 'ClickButton
 
-  <Fact>
-  Public Sub LoadCsvTakesColumnNamesFromHeader()
-    Dim table As DataTable = ClickButton("ButtonLoadCsv", True, "Column")
-    Assert.Equal("EmployeeID,LastName,FirstName,Title,City", String.Join(",", table.Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName)))
+  ''' <summary>
+  ''' The shipped file's records, read under its header's names.
+  ''' </summary>
+  Private Shared Sub AssertEmployees(ByVal table As DataTable)
     Assert.Equal(4, table.Rows.Count)
     Assert.Equal("Moreau", table.Rows(0)("LastName"))
     Assert.Equal("Manager, Sales", table.Rows(1)("Title"))
     Assert.Equal("Brno", table.Rows(3)("City"))
+  End Sub 'AssertEmployees
+
+  <Fact>
+  Public Sub LoadCsvTakesColumnNamesFromHeader()
+    Dim table As DataTable = ClickButton("ButtonLoadCsv", True, "Column")
+    Assert.Equal("EmployeeID,LastName,FirstName,Title,City", String.Join(",", table.Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName)))
+    AssertEmployees(table)
   End Sub 'LoadCsvTakesColumnNamesFromHeader
 
   <Fact>
@@ -40,10 +47,7 @@ Public Class Form1Tests
   Public Sub UseReadXmlLoadsEveryRecord()
     Dim table As DataTable = ClickButton("ButtonReadXml", True, "Column")
     Assert.Equal("row", table.TableName)
-    Assert.Equal(4, table.Rows.Count)
-    Assert.Equal("Moreau", table.Rows(0)("LastName"))
-    Assert.Equal("Manager, Sales", table.Rows(1)("Title"))
-    Assert.Equal("Brno", table.Rows(3)("City"))
+    AssertEmployees(table)
   End Sub 'UseReadXmlLoadsEveryRecord
 
   <Fact>
