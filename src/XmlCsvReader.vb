@@ -18,7 +18,7 @@ Namespace Global.XmlNet.VB
     Private names As New NameTable()
 
     ''' <summary>
-    ''' Prefix of the column names, numbered from 1, when the file has no header.
+    ''' Prefix of the column names, numbered from 1, when the file has no header or for fields past it.
     ''' </summary>
     Public Property CsvColumnPrefix As String = "Column"
 
@@ -69,7 +69,7 @@ Namespace Global.XmlNet.VB
     End Function 'ParseLine
 
     Private Function AttributeName(ByVal i As Integer) As String
-      If headerNames IsNot Nothing Then Return names.Add(headerNames(i))
+      If headerNames IsNot Nothing AndAlso i < headerNames.Length Then Return names.Add(headerNames(i))
       Return names.Add(CsvColumnPrefix & (i + 1))
     End Function 'AttributeName
 

@@ -4,10 +4,15 @@
 Public Class Form1Tests
 
   ''' <summary>
-  ''' Shows Form1, sets its header box and prefix, clicks a button and reads back the grid's table.
+  ''' Shows Form1 on the shipped file or on csv, sets its header box and prefix, clicks a button and
+  ''' reads back the grid's table.
   ''' </summary>
-  Private Shared Function ClickButton(ByVal button As String, ByVal header As Boolean, ByVal prefix As String) As DataTable
+  Private Shared Function ClickButton(ByVal button As String, ByVal header As Boolean, ByVal prefix As String, Optional ByVal csv As String = Nothing) As DataTable
     Environment.CurrentDirectory = Path.GetDirectoryName(GetType(Form1).Assembly.Location)
+    If csv IsNot Nothing Then
+      Environment.CurrentDirectory = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "csv")).FullName
+      File.WriteAllText("employees.csv", csv)
+    End If
     Using form As New Form1()
       form.Show()
       CType(form.Controls("hasHeader"), CheckBox).Checked = header
@@ -32,6 +37,8 @@ Public Class Form1Tests
     Dim table As DataTable = ClickButton("ButtonLoadCsv", True, "Column")
     Assert.Equal("EmployeeID,LastName,FirstName,Title,City", String.Join(",", table.Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName)))
     AssertEmployees(table)
+    table = ClickButton("ButtonLoadCsv", True, "F", "A" & vbLf & "1" & vbLf & "2,3")
+    Assert.Equal("3", table.Rows(1)("F2"))
   End Sub 'LoadCsvTakesColumnNamesFromHeader
 
   <Fact>
