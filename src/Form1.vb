@@ -41,7 +41,7 @@ Public Class Form1
         Dim row As DataRow = table.NewRow()
         i = 0
         While i < csvReader.AttributeCount
-          row.Item(i) = csvReader(i).ToString()
+          row.Item(i) = csvReader(i)
           i = i + 1
         End While
         table.Rows.Add(row)
